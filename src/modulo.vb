@@ -1,0 +1,9 @@
+''' <summary>
+''' This state is shared between the class and the form. Each call to Avvia overwrites it.
+''' </summary>
+Module Modulo
+
+    Public ConnessioneDatabase As String
+    Public strCollegamento As String
+
+End Module
