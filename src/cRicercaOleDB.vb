@@ -118,6 +118,7 @@ Public Class cRicercaOleDB
             val(0) = ""
             val(1) = ""
         End If
+        Maschera.Dispose()
         'lancia evento
         RaiseEvent ValoreGenerato(val)
     End Sub

@@ -67,7 +67,8 @@ Friend Class frmCerca
 
 #Region "Dichiarazioni"
     ''' <summary>
-    ''' This is the list index of the last clicked row. It is used only after OK becomes enabled.
+    ''' This is the list index of the row to return: the one selected when OK is pressed, else the
+    ''' last clicked one. It is used only after OK becomes enabled.
     ''' </summary>
     Dim intIndex As Integer
     Dim strIdCampoSel As String
@@ -170,6 +171,7 @@ Friend Class frmCerca
     Private Sub ValoriRitorno()
         ' SubItems includes the item's own text as entry 0, so the array gets one slot per column.
         ' For example, 4 columns give Valore(0 To 3).
+        If Lista.SelectedIndices.Count > 0 Then intIndex = Lista.SelectedIndices(0)
         ReDim Preserve Valore(Lista.Items(intIndex).SubItems.Count - 1)
         'trasposizione dalla listview alla matrice
         Valore(0) = Lista.Items(intIndex).Text

@@ -8,8 +8,8 @@ Module modListView
     ''' </summary>
     Friend sCampiNascosti() As Integer
     ''' <summary>
-    ''' This connection is shared by every load. It is opened by ApriConnessione and closed on both
-    ''' the success path and the error path, so the next search can set a new connection string.
+    ''' This connection is shared by every load. It is opened by ApriConnessione and closed on every
+    ''' way out of the load, so the next search can set a new connection string.
     ''' </summary>
     Private Conn As New System.Data.OleDb.OleDbConnection
     '*********************************************************************************
@@ -65,6 +65,8 @@ Module modListView
             Next
 
             If LV.Columns.Count = 0 Then
+                dr.Close()
+                Conn.Close()
                 Return False
             End If
 
@@ -93,10 +95,10 @@ Module modListView
                             ElseIf Date.TryParseExact(field, "d", c, DateTimeStyles.None, MyResult) Then
                                 field = MyResult.ToShortDateString
                             Else
-                                ' A 10-character value such as "25/12/2020" keeps its date. Any
-                                ' other value is shown as a short time, for example "14:30:00"
-                                ' becomes "14:30".
-                                If field.Length = 10 Then
+                                ' A value with a date part, such as "12/25/2020 2:30:00 PM" under
+                                ' another culture, keeps its date. A time alone is shown as a
+                                ' short time, for example "14:30:00" becomes "14:30".
+                                If CDate(field).Date <> Date.MinValue Then
                                     field = CDate(field).ToShortDateString
                                 Else
                                     field = FormatDateTime(CDate(field), DateFormat.ShortTime)

@@ -16,6 +16,7 @@ Public Class MascheraTest
     Private ReadOnly Messaggi As New List(Of String)
 
     Public Sub New()
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("it-IT")
         Using Conn As New SqliteConnection("Data Source=" & Db)
             Conn.Open()
             Dim Cmd As New SqliteCommand("CREATE TABLE clienti (CodCli INTEGER, RagSocCli TEXT, Ordine DATETIME, Orario TEXT, Note TEXT);" &
@@ -34,7 +35,6 @@ Public Class MascheraTest
     ''' boxes met before are noted in Messaggi and closed. Returns what ValoreGenerato received.
     ''' </summary>
     Private Function Avvia(ByVal Sql As String, ByVal Azione As Action(Of Form), ByVal ParamArray Nascosti() As Integer) As String()
-        Thread.CurrentThread.CurrentCulture = New CultureInfo("it-IT")
         Dim Ricevuti() As String = Nothing
         Dim Errore As Exception = Nothing
         Dim Giri As Integer = 0
@@ -97,6 +97,13 @@ Public Class MascheraTest
                 Assert.Equal("01/03/2021", Lista.Items(1).SubItems(2).Text)
                 Annulla(Maschera)
             End Sub)
+        ' Under another culture the dates keep their date, in that culture's short form.
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("en-US")
+        Avvia("SELECT Ordine FROM clienti",
+            Sub(Maschera)
+                Assert.Equal({"12/25/2020", "3/1/2021"}, Controllo(Of ListView)(Maschera, "Lista").Items.Cast(Of ListViewItem).Select(Function(r) r.Text))
+                Annulla(Maschera)
+            End Sub)
         Assert.Empty(Messaggi)
     End Sub
 
@@ -119,8 +126,10 @@ Public Class MascheraTest
             Sub(Maschera)
                 Dim Ok = Controllo(Of Button)(Maschera, "OK_Button")
                 Assert.False(Ok.Enabled)
-                Clicca(Maschera, 1)
+                Clicca(Maschera, 0)
                 Assert.True(Ok.Enabled)
+                ' The arrow keys move the selection; Enter then confirms the selected row.
+                Controllo(Of ListView)(Maschera, "Lista").Items(1).Selected = True
                 Ok.PerformClick()
             End Sub)
         Assert.Equal({"27", "Rossi", "01/03/2021", "09:05", "nota"}, Valori)
@@ -148,6 +157,7 @@ Public Class MascheraTest
 
     <Theory>
     <InlineData("SELECT * FROM clienti WHERE CodCli = 0", False, "")>
+    <InlineData("UPDATE clienti SET Note = 'x'", False, "")>
     <InlineData("SELECT * FROM fornitori", False, "RicercaDB-ModListView: SQLite error" & vbCrLf & "no such table: fornitori")>
     <InlineData("SELECT * FROM clienti", True, "RicercaDB-ModListView: Unable to open the database file")>
     Public Sub NothingToShowHidesTheListBehindTheMessage(ByVal Sql As String, ByVal SenzaFile As Boolean, ByVal Messaggio As String)
@@ -160,6 +170,14 @@ Public Class MascheraTest
                 Assert.Equal("Non ci sono record nella tabella", Etichetta.Text)
                 Annulla(Maschera)
             End Sub)
+        ' The next search still lists its rows.
+        If Not SenzaFile Then
+            Avvia("SELECT * FROM clienti",
+                Sub(Maschera)
+                    Assert.Equal(2, Controllo(Of ListView)(Maschera, "Lista").Items.Count)
+                    Annulla(Maschera)
+                End Sub)
+        End If
         Assert.Equal(Messaggio, String.Join("|", Messaggi))
     End Sub
 End Class
