@@ -121,7 +121,7 @@ Public Class MascheraTest
     End Sub
 
     <Fact>
-    Public Sub OkReturnsEveryValueOfTheClickedRow()
+    Public Sub OkReturnsEveryValueOfTheSelectedRow()
         Dim Valori = Avvia("SELECT * FROM clienti",
             Sub(Maschera)
                 Dim Ok = Controllo(Of Button)(Maschera, "OK_Button")
