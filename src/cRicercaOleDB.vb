@@ -100,7 +100,7 @@ Public Class cRicercaOleDB
         ConnessioneDatabase = ConnessioneDb
 
         ' This query runs as is, once, when the form loads.
-        strCollegamento = strSQL
+        strSQLRicerca = strSQL
         'titolo
         Maschera.Text = TitoloApplicazione
         'visualizzazione della maschera

@@ -25,7 +25,7 @@ Module modListView
 
         Dim i As Integer
         Dim a As System.Windows.Forms.HorizontalAlignment
-        Dim x As Boolean
+        Dim blnRecordTrovati As Boolean
         Dim cmd As New OleDbCommand
         Dim c As CultureInfo
         Dim MyResult As Date
@@ -39,7 +39,7 @@ Module modListView
         strLanguage = "it-IT"
 
         Try
-            x = False
+            blnRecordTrovati = False
 
             '*** svuota listview
             LV.Items.Clear()
@@ -51,7 +51,7 @@ Module modListView
             End If
 
             cmd.Connection = Conn
-            cmd.CommandText = strCollegamento
+            cmd.CommandText = strSQLRicerca
 
             '*** crea i Columns della LV, prendendoli dalla Recordset
             Dim dr As OleDbDataReader = cmd.ExecuteReader()
@@ -72,9 +72,10 @@ Module modListView
 
             '*** riempie la LV con i valori della Recordset
             ReDim MyArr(dr.FieldCount - 1)
-            ' x becomes True only if at least one row is read, so an empty result returns False.
+            ' blnRecordTrovati becomes True only if at least one row is read, so an empty result
+            ' returns False.
             While dr.Read()
-                x = True
+                blnRecordTrovati = True
                 For i = 0 To MyArr.Length - 1
                     If Not dr.IsDBNull(i) Then
                         field = dr.GetValue(i)
@@ -121,7 +122,7 @@ Module modListView
 
             '*** auto-applica la larghezza delle colonne in base ai contenuti
             AggiustaLarghezzaColonne(LV)
-            Return x
+            Return blnRecordTrovati
         Catch exc As Exception
             ' Errors from the query, from date conversion or from an out-of-range hidden index all
             ' end here.

@@ -4,6 +4,6 @@
 Module Modulo
 
     Public ConnessioneDatabase As String
-    Public strCollegamento As String
+    Public strSQLRicerca As String
 
 End Module
