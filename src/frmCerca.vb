@@ -107,7 +107,6 @@ Friend Class frmCerca
     '*********************************************************************************
     Public Function ApriConnessione() As Boolean
         Dim Controllo As Boolean = False
-        Dim Ritorno As Boolean = False
         Try
             ' ConnessioneDatabase must already be set; Avvia does this before showing the form.
             conn.ConnectionString = ConnessioneDatabase

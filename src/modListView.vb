@@ -24,7 +24,6 @@ Module modListView
            (ByRef LV As ListView, Optional ByRef MaxRecords As Integer = 0) As Boolean
 
         Dim i As Integer
-        Dim a As System.Windows.Forms.HorizontalAlignment
         Dim blnRecordTrovati As Boolean
         Dim cmd As New OleDbCommand
         Dim c As CultureInfo
@@ -56,12 +55,9 @@ Module modListView
             '*** crea i Columns della LV, prendendoli dalla Recordset
             Dim dr As OleDbDataReader = cmd.ExecuteReader()
             For i = 0 To dr.FieldCount - 1
-                If LV.Columns.Count = 0 Then
-                    a = System.Windows.Forms.HorizontalAlignment.Left
-                End If
                 ' There is one column per field, with the field name as the header, so column
                 ' indices match field indices.
-                LV.Columns.Add((dr.GetName(i)))
+                LV.Columns.Add(dr.GetName(i))
             Next
 
             If LV.Columns.Count = 0 Then
